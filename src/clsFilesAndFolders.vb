@@ -332,15 +332,15 @@ Public Class clsFilesAndFolders
     End Function
 
     ''' <summary>
-    ''' Returns the text after the last backslash. Example: "C:\a\b.txt" gives "b.txt". A trailing
-    ''' backslash gives "", and a path with only forward slashes comes back whole. Returns "" on
-    ''' exception.
+    ''' Returns the text after the last backslash or the system's own separator. Example:
+    ''' "C:\a\b.txt" gives "b.txt". A trailing backslash gives "", and on Windows a path with only
+    ''' forward slashes comes back whole. Returns "" on exception.
     ''' </summary>
     Public Function GetFolderFromPath(ByVal inPath As String) As String
         Dim outFolder As String = ""
         Dim folders() As String
         Try
-            folders = inPath.Split("\"c)
+            folders = inPath.Split("\"c, Path.DirectorySeparatorChar)
             outFolder = folders(UBound(folders))
         Catch ex As Exception
 
@@ -437,11 +437,10 @@ Public Class clsFilesAndFolders
         Dim strShortcutPath As String
         Dim oWshShell As WshShell
         Dim oWshShortcut As WshShortcut
-        Dim oWshShellGuid As New Guid("72C24DD5-D70A-438B-8A42-98424B88AFB8")
 
         Try
-            ' The shell object is created from its class ID at run time.
-            oWshShell = Activator.CreateInstance(Type.GetTypeFromCLSID(oWshShellGuid))
+            ' The shell object is created from its ProgId at run time.
+            oWshShell = CreateObject("WScript.Shell")
             strShortcutPath = Path.Combine(My.Computer.FileSystem.SpecialDirectories.Desktop, strName + ".lnk")
 
             ' An existing shortcut with this name is replaced.

@@ -165,7 +165,8 @@ Public Class clsIniFile
                             End If
                             headerComments(headerCommentCount) = s
                         End If
-                    Case Is = (Left(s, 1) = "[")
+                    ' The value tested here is False, so a line starting with "[" matches.
+                    Case Is = (Left(s, 1) <> "[")
                         If inSection = False Then
                             'we just finished reading in the Ini Header
                             'so resize the headerComments() array

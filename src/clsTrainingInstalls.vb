@@ -70,6 +70,7 @@ Public Class clsTrainingInstalls
     Private mstrTrainingDownloads As String
     Private mCoursesAvailable As Integer
     Private mMyFSO As New IWshRuntimeLibrary.FileSystemObject
+    Private mFilesAndFolders As New clsFilesAndFolders
     Private WorkspaceFolders() As String = {"Interfaces", "Prefs", "Projects", "Standards", "Users"}
 
     Public Sub New()
@@ -221,7 +222,7 @@ Public Class clsTrainingInstalls
         UpdateStatus("Installing Course Lab Files", "Please Wait...", True)
         If FromWeb Then
             If Not Directory.Exists(mstrTrainingDownloads) Then
-                If Not CreatePath(mstrTrainingDownloads) Then
+                If Not mFilesAndFolders.CreatePath(mstrTrainingDownloads) Then
                     MsgBox("Cannot create required folder for downloads" & vbNewLine & mstrTrainingDownloads,
                            MsgBoxStyle.Exclamation, My.Application.Info.Title)
                     frmStatus.Hide()
@@ -237,7 +238,7 @@ Public Class clsTrainingInstalls
                     System.Windows.Forms.Application.DoEvents()
 
                     'Load web object and dl using zip_filename and store label files to temp
-                    If Not DownloadAndUnZip((mMyCourses(i).ZipFileName)) Then
+                    If Not New clsWebZip().DownloadAndUnZip(mLABFILES_URL & mMyCourses(i).ZipFileName, Path.Combine(mstrTrainingDownloads, mMyCourses(i).ZipFileName), mstrTrainingDownloads) Then
                         MsgBox(mMyCourses(i).TrainingApplication & " " & mMyCourses(i).TrainingClass & " is unavailable for download." & vbNewLine & "Please contact CyneLia for assistance", MsgBoxStyle.Exclamation, My.Application.Info.Title)
                         StatusForm.Hide()
                         Exit Function
@@ -251,7 +252,7 @@ Public Class clsTrainingInstalls
                         SourceFolder = mMyCourses(i).WorkspacePathIn & "\" & WorkspaceFolders(j)
                         DestinationFolder = mMyCourses(i).WorkspacePathOut & "\" & WorkspaceFolders(j)
                         If StrComp(WorkspaceFolders(j), "Projects", CompareMethod.Text) = 0 Then
-                            If Not CreatePath(DestinationFolder) Then
+                            If Not mFilesAndFolders.CreatePath(DestinationFolder) Then
                                 TempFolder = "Cannot create folder" & vbNewLine & DestinationFolder
                                 MsgBox(TempFolder, MsgBoxStyle.Exclamation, My.Application.Info.Title)
                                 StatusForm.Hide()
@@ -269,7 +270,7 @@ Public Class clsTrainingInstalls
                         Exit Function
                     End If
                     ShortcutArgs = "-wc" & Chr(34) & ConfigFile & Chr(34)
-                    CreateShortcut("CyneLia Training " & myTrainingApp.ShortName, myTrainingApp.AppPath & myTrainingApp.AppExe,
+                    mFilesAndFolders.CreateShortcut("CyneLia Training " & myTrainingApp.ShortName, myTrainingApp.AppPath & myTrainingApp.AppExe,
                                    ShortcutArgs, myTrainingApp.AppPath & myTrainingApp.AppExe & ", 0")
                 End If
 
@@ -334,12 +335,12 @@ Public Class clsTrainingInstalls
             MsgBox(ErrMsg, MsgBoxStyle.Exclamation, My.Application.Info.Title)
             Exit Function
         End If
-        If Not CreatePath(DestinationFolder) Then
+        If Not mFilesAndFolders.CreatePath(DestinationFolder) Then
             ErrMsg = strName & ":  Cannot create folder" & vbNewLine & DestinationFolder
             MsgBox(ErrMsg, MsgBoxStyle.Exclamation, My.Application.Info.Title)
             Exit Function
         End If
-        If Not CopyFolderStructure(SourceFolder, DestinationFolder, True) Then
+        If Not mFilesAndFolders.CopyFolder(SourceFolder, DestinationFolder) Then
             ErrMsg = strName & ":  Cannot create sub folders" & vbNewLine & DestinationFolder
             MsgBox(ErrMsg, MsgBoxStyle.Exclamation, My.Application.Info.Title)
             Exit Function

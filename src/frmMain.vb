@@ -29,17 +29,26 @@ Public Class frmMain
                 lblVersion.Text = "MicroStation V8i(SELECTseries) compatible release not found"
             Case 1
                 ' Select ONLY installed application
-                If myTrainingApps(0).AppExeExists And myTrainingApps(0).WorkspacePathExists And myTrainingApps(0).SystemPathExists Then
-                    UpdateCourseSelections()
-                    myTrainingApp = myTrainingApps(0)
-                    lblVersion.Text = myTrainingApp.Name & " - " & myTrainingApp.Version
-                Else
-                    ' Not install compatible version found
-                    lblVersion.Text = "MicroStation V8i(SELECTseries) compatible release not found"
-                End If
+                SelectTrainingApp(myTrainingApps(0))
             Case Else
                 lblVersion.Text = "Multiple compatible applications are installed - Select one"
         End Select
+
+    End Sub
+
+    ''' <summary>
+    ''' Configures the window for one release, at start or when chosen in the versions window.
+    ''' </summary>
+    Friend Sub SelectTrainingApp(ByVal TrainingApp As clsBentley.ApplicationInfo)
+
+        If TrainingApp.AppExeExists And TrainingApp.WorkspacePathExists And TrainingApp.SystemPathExists Then
+            UpdateCourseSelections()
+            myTrainingApp = TrainingApp
+            lblVersion.Text = myTrainingApp.Name & " - " & myTrainingApp.Version
+        Else
+            ' Not install compatible version found
+            lblVersion.Text = "MicroStation V8i(SELECTseries) compatible release not found"
+        End If
 
     End Sub
 
