@@ -37,7 +37,7 @@ Partial Class frmMicroStationVersions
         Me.lvVersions.Location = New System.Drawing.Point(12, 12)
         Me.lvVersions.MultiSelect = False
         Me.lvVersions.Name = "lvVersions"
-        Me.lvVersions.Size = New System.Drawing.Size(760, 180)
+        Me.lvVersions.Size = New System.Drawing.Size(860, 180)
         Me.lvVersions.TabIndex = 0
         Me.lvVersions.View = System.Windows.Forms.View.Details
         '
@@ -59,21 +59,21 @@ Partial Class frmMicroStationVersions
         'chProgramFound
         '
         Me.chProgramFound.Text = "Program found"
-        Me.chProgramFound.Width = 85
+        Me.chProgramFound.Width = 100
         '
         'chWorkspaceFound
         '
         Me.chWorkspaceFound.Text = "Workspace found"
-        Me.chWorkspaceFound.Width = 85
+        Me.chWorkspaceFound.Width = 100
         '
         'chSystemFound
         '
         Me.chSystemFound.Text = "System found"
-        Me.chSystemFound.Width = 85
+        Me.chSystemFound.Width = 100
         '
         'btnSelect
         '
-        Me.btnSelect.Location = New System.Drawing.Point(672, 200)
+        Me.btnSelect.Location = New System.Drawing.Point(772, 200)
         Me.btnSelect.Name = "btnSelect"
         Me.btnSelect.Size = New System.Drawing.Size(100, 27)
         Me.btnSelect.TabIndex = 1
@@ -82,7 +82,7 @@ Partial Class frmMicroStationVersions
         '
         'frmMicroStationVersions
         '
-        Me.ClientSize = New System.Drawing.Size(784, 239)
+        Me.ClientSize = New System.Drawing.Size(884, 239)
         Me.Controls.Add(Me.btnSelect)
         Me.Controls.Add(Me.lvVersions)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
