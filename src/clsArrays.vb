@@ -200,7 +200,7 @@ Public Class clsArrays
 
         ' This runs outside the Try, so a Nothing inCollection throws to the caller instead of
         ' being swallowed.
-        ReDim arrOut(inCollection.Count)
+        ReDim arrOut(inCollection.Count - 1)
 
         Try
             ' Each item is converted to String as it is read. An item that cannot convert raises
@@ -217,11 +217,11 @@ Public Class clsArrays
 
     End Sub
 
-    Public Sub FromCollection(ByVal inCollection As Collection, ByVal arrOut() As Long)
+    Public Sub FromCollection(ByVal inCollection As Collection, ByRef arrOut() As Long)
         Dim Item As Long
         Dim I As Integer = -1
 
-        ReDim arrOut(inCollection.Count)
+        ReDim arrOut(inCollection.Count - 1)
 
         Try
             For Each Item In inCollection
@@ -236,11 +236,11 @@ Public Class clsArrays
 
     End Sub
 
-    Public Sub FromCollection(ByVal inCollection As Collection, ByVal arrOut() As Integer)
+    Public Sub FromCollection(ByVal inCollection As Collection, ByRef arrOut() As Integer)
         Dim Item As Integer
         Dim I As Integer = -1
 
-        ReDim arrOut(inCollection.Count)
+        ReDim arrOut(inCollection.Count - 1)
 
         Try
             For Each Item In inCollection
@@ -255,11 +255,11 @@ Public Class clsArrays
 
     End Sub
 
-    Public Sub FromCollection(ByVal inCollection As Collection, ByVal arrOut() As Short)
+    Public Sub FromCollection(ByVal inCollection As Collection, ByRef arrOut() As Short)
         Dim Item As Short
         Dim I As Integer = -1
 
-        ReDim arrOut(inCollection.Count)
+        ReDim arrOut(inCollection.Count - 1)
 
         Try
             For Each Item In inCollection
@@ -274,11 +274,11 @@ Public Class clsArrays
 
     End Sub
 
-    Public Sub FromCollection(ByVal inCollection As Collection, ByVal arrOut() As Byte)
+    Public Sub FromCollection(ByVal inCollection As Collection, ByRef arrOut() As Byte)
         Dim Item As Byte
         Dim I As Integer = -1
 
-        ReDim arrOut(inCollection.Count)
+        ReDim arrOut(inCollection.Count - 1)
 
         Try
             For Each Item In inCollection
@@ -293,11 +293,11 @@ Public Class clsArrays
 
     End Sub
 
-    Public Sub FromCollection(ByVal inCollection As Collection, ByVal arrOut() As Double)
+    Public Sub FromCollection(ByVal inCollection As Collection, ByRef arrOut() As Double)
         Dim Item As Double
         Dim I As Integer = -1
 
-        ReDim arrOut(inCollection.Count)
+        ReDim arrOut(inCollection.Count - 1)
 
         Try
             For Each Item In inCollection
@@ -312,11 +312,11 @@ Public Class clsArrays
 
     End Sub
 
-    Public Sub FromCollection(ByVal inCollection As Collection, ByVal arrOut() As Single)
+    Public Sub FromCollection(ByVal inCollection As Collection, ByRef arrOut() As Single)
         Dim Item As Single
         Dim I As Integer = -1
 
-        ReDim arrOut(inCollection.Count)
+        ReDim arrOut(inCollection.Count - 1)
 
         Try
             For Each Item In inCollection

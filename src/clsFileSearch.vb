@@ -15,7 +15,7 @@ Public Class clsFileSearch
         objFSO = New IWshRuntimeLibrary.FileSystemObject
     End Sub
 
-    Public Sub LogPath(ByVal strPARENT As String, ByVal strFNAMES() As String, ByVal lngPptrs() As Long, ByVal strPaths() As String)
+    Public Sub LogPath(ByVal strPARENT As String, ByRef strFNAMES() As String, ByRef lngPptrs() As Long, ByRef strPaths() As String)
         '---------------------------------------------------------------------------
         'THIS SEARCH STARTS IN THE GIVEN PARENT FOLDER WHICH WILL NOT BE INCLUDED.
         'wHAT IS COLLECTED ARE ALL THE FILENAMES FROM THIS FOLDER ON DOWN.
@@ -80,7 +80,7 @@ Public Class clsFileSearch
     ''' Only the direct subfolders of strPARENT are listed. Entry 0 is the parent without a trailing
     ''' backslash, and the others are joined to it with "\".
     ''' </summary>
-    Public Sub GetFolders(ByVal strPARENT As String, strPaths() As String)
+    Public Sub GetFolders(ByVal strPARENT As String, ByRef strPaths() As String)
         'THIS SEARCH STARTS IN THE GIVEN PARENT FOLDER WHICH WILL NOT BE INCLUDED.
         'wHAT IS COLLECTED ARE ALL THE FolderNames from this folder ON DOWN.
         '---------------------------------------------------------------------------

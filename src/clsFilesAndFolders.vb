@@ -121,7 +121,7 @@ Public Class clsFilesAndFolders
                         bFileName = GetBaseName(FilePaths(I))
                         If bFileName.Contains(oldName) Then
                             bFileName = Path.Combine(outPath, GetFolderFromPath(FilePaths(I)))
-                            newPath = bFileName.Replace(oldName, newName)
+                            newPath = Path.Combine(outPath, GetFolderFromPath(FilePaths(I)).Replace(oldName, newName))
                             ' File.Move throws if a file with the new name is already there. The
                             ' Catch then ends the whole copy with False.
                             File.Move(bFileName, newPath)
@@ -274,7 +274,9 @@ Public Class clsFilesAndFolders
             If Directory.Exists(inPath) Then
                 FilePaths = Directory.GetFiles(inPath)
                 ' Files of a folder are added before those of its subfolders.
-                mArray.ToCollection(FilePaths, colFiles)
+                For Each FilePath As String In FilePaths
+                    colFiles.Add(FilePath)
+                Next
                 FolderPaths = Directory.GetDirectories(inPath)
                 LB = LBound(FolderPaths)
                 UB = UBound(FolderPaths)
@@ -317,7 +319,9 @@ Public Class clsFilesAndFolders
         Try
             If Directory.Exists(inPath) Then
                 FolderPaths = Directory.GetDirectories(inPath)
-                mArray.ToCollection(FolderPaths, colFolders)
+                For Each FolderPath As String In FolderPaths
+                    colFolders.Add(FolderPath)
+                Next
                 LB = LBound(FolderPaths)
                 UB = UBound(FolderPaths)
                 For I = LB To UB

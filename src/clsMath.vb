@@ -211,7 +211,7 @@ Public Class clsMath
     ''' </summary>
     Private Sub GetBearing(ByRef outAngle As Double, ByRef bearingLabel_NorthSouth As String, ByRef bearingLabel_EastWest As String)
         'CONVERT DECIMAL-DEGREES TO BEARING FORMAT
-        While outAngle >= 360
+        While outAngle >= PIx2
             outAngle -= PIx2
         End While
         '
@@ -264,12 +264,13 @@ Public Class clsMath
 
     Public Function DecimalDegreesToBearing(ByVal inValue As Double) As String
         'RETURN BEARING AS FORMATTED STRING
-        Dim dblRadians As Double = inValue
+        Dim dblRadians As Double = DegreesToRadians(inValue)
         Dim strBearingLabel_EastWest As String = ""
         Dim strBearingLabel_NorthSouth As String = ""
 
-        'GET BEARING
+        'GET BEARING, BACK IN DECIMAL DEGREES
         GetBearing(dblRadians, strBearingLabel_NorthSouth, strBearingLabel_EastWest)
+        dblRadians = RadiansToDegrees(dblRadians)
 
         'RETURN BEARING
         DecimalDegreesToBearing = strBearingLabel_NorthSouth & " " & dblRadians.ToString & " " & strBearingLabel_EastWest
@@ -633,10 +634,14 @@ Public Class clsMath
         Dim uy As Double = LineEnd.Y - LineStart.Y
         Dim uz As Double = LineEnd.Z - LineStart.Z
         Dim luSq As Double = ux * ux + uy * uy + uz * uz
-        vl = ux * TestPt.X + uy * TestPt.Y + uz * TestPt.Z
-        p = Math.Sqrt(TestPt.X * TestPt.X + TestPt.Y * TestPt.Y + TestPt.Z * TestPt.Z)
+        'VECTOR FROM THE LINE START TO THE TEST POINT
+        Dim wx As Double = TestPt.X - LineStart.X
+        Dim wy As Double = TestPt.Y - LineStart.Y
+        Dim wz As Double = TestPt.Z - LineStart.Z
+        vl = ux * wx + uy * wy + uz * wz
+        p = Math.Sqrt(luSq)
         u = vl / p
-        L = Math.Sqrt(luSq - u * u)
+        L = Math.Sqrt(wx * wx + wy * wy + wz * wz - u * u)
 
         DistancePointToLine3D = L
     End Function
@@ -674,20 +679,24 @@ Public Class clsMath
         Dim LenAB_CD As Double
         Dim A, B, C As Double
 
-        LenAB = Math.Sqrt(Line2_Start.X * Line2_Start.X + Line2_Start.Y * Line2_Start.Y + Line2_Start.Z * Line2_Start.Z)
-        LenCD = Math.Sqrt(Line2_End.X * Line2_End.X + Line2_End.Y * Line2_End.Y + Line2_End.Z * Line2_End.Z)
+        'DIRECTIONS OF THE TWO LINES
+        Dim AB As pt3D = VectorSubract3D(Line1_Start, Line1_End)
+        Dim CD As pt3D = VectorSubract3D(Line2_Start, Line2_End)
 
-        LenAB_CD = Line2_Start.X * Line2_End.X + Line2_Start.Y * Line2_End.Y + Line2_Start.Z * Line2_End.Z
+        LenAB = Math.Sqrt(AB.X * AB.X + AB.Y * AB.Y + AB.Z * AB.Z)
+        LenCD = Math.Sqrt(CD.X * CD.X + CD.Y * CD.Y + CD.Z * CD.Z)
+
+        LenAB_CD = AB.X * CD.X + AB.Y * CD.Y + AB.Z * CD.Z
 
         If LenAB_CD = LenAB * LenCD Then
             'Then calculate the distance from Line2_End and Line2 Line1_End
             DistanceLineToLine = DistancePointToLine3D(Line2_End, Line1_Start, Line1_End)
         Else
-            'Calculate 3DVector that is perpendicular to Line2
-            VectorCrossProduct(A, B, C, Line2_Start.X, Line2_Start.Y, Line2_Start.Z, Line2_End.X, Line2_End.Y, Line2_End.Z)
+            'Calculate 3DVector that is perpendicular to both lines
+            VectorCrossProduct(A, B, C, AB.X, AB.Y, AB.Z, CD.X, CD.Y, CD.Z)
 
-            'Calculate the distance from the two triangles
-            DistanceLineToLine = DistancePointToPlane(Line1_Start.X, Line1_Start.Y, Line1_Start.Z, Line1_End.X, Line1_End.Y, Line1_End.Z, A, B, C)
+            'Calculate the distance from Line1_Start to the plane through Line2 parallel to both lines
+            DistanceLineToLine = DistancePointToPlane(Line1_Start.X, Line1_Start.Y, Line1_Start.Z, Line2_Start.X, Line2_Start.Y, Line2_Start.Z, A, B, C)
         End If
     End Function
 
@@ -971,13 +980,19 @@ Public Class clsMath
     End Function
 
     Public Function PointOnLineAtDistance2D(ByVal pt1 As pt2D, ByVal pt2 As pt2D, ByVal dDist As Double) As pt2D
+        'RETURN THE POINT dDist FROM pt1 TOWARD pt2
         Dim outPt As pt2D
+        Dim dRatio As Double = dDist / DistanceBetweenPoints2D(pt1, pt2)
+        outPt.X = pt1.X + (pt2.X - pt1.X) * dRatio
+        outPt.Y = pt1.Y + (pt2.Y - pt1.Y) * dRatio
         PointOnLineAtDistance2D = outPt
     End Function
 
+    ''' <summary>
+    ''' Works in plan: Z is left at 0.
+    ''' </summary>
     Public Function PointOnLineAtDistance2D(ByVal pt1 As pt3D, ByVal pt2 As pt3D, ByVal dDist As Double) As pt3D
-        Dim outPt As pt3D
-        PointOnLineAtDistance2D = outPt
+        PointOnLineAtDistance2D = ConvertPt2dToPt3d(PointOnLineAtDistance2D(ConvertPt3dToPt2d(pt1), ConvertPt3dToPt2d(pt2), dDist))
     End Function
 
     Public Function VectorAdd2D(ByVal Vector1 As pt2D, ByVal Vector2 As pt2D) As pt2D
@@ -1118,7 +1133,8 @@ Public Class clsMath
         Dim intLbound As Integer
         Dim intUbound As Integer
 
-        u = VectorCrossProduct3D(points(intLbound), points(intLbound + 1))
+        'NORMAL FROM THE FIRST TWO EDGES
+        u = VectorCrossProduct3D(VectorSubract3D(points(intLbound), points(intLbound + 1)), VectorSubract3D(points(intLbound + 1), points(intLbound + 2)))
         ax = Math.Abs(u.X)
         ay = Math.Abs(u.Y)
         az = Math.Abs(u.Z)
@@ -1149,11 +1165,11 @@ Public Class clsMath
 
         Select Case coord
             Case 1
-                s = s * (An / (2 * ax))
+                s = s * (An / ax)
             Case 2
-                s = s * (An / (2 * ay))
+                s = s * (An / ay)
             Case Else
-                s = s * (An / (2 * az))
+                s = s * (An / az)
         End Select
 
         AreaPolygon3D = s
@@ -1424,7 +1440,7 @@ Public Class clsMath
         intLbound = LBound(points)
         intUbound = UBound(points)
         '
-        If Not FloatEqual(points(intLbound).X, points(intUbound).X) And Not FloatEqual(points(intLbound).Y, points(intUbound).Y) Then
+        If Not (FloatEqual(points(intLbound).X, points(intUbound).X) And FloatEqual(points(intLbound).Y, points(intUbound).Y)) Then
             'NOT A CLOSED POLYGON
             intUbound += 1
             ' points is a ByVal array, so ReDim Preserve makes a new array for this local variable
@@ -1439,13 +1455,13 @@ Public Class clsMath
         intUbound -= 1
         For X = intLbound To intUbound
             Factor = points(X).X * points(X + 1).Y - points(X + 1).X * points(X).Y
-            ptCentroid.X += points(X).X * points(X + 1).X * Factor
-            ptCentroid.Y += points(X).Y * points(X + 1).Y * Factor
+            ptCentroid.X += (points(X).X + points(X + 1).X) * Factor
+            ptCentroid.Y += (points(X).Y + points(X + 1).Y) * Factor
         Next X
-        'GET THE NEW AREA
+        'GET THE NEW AREA (AreaPolygon2D's sign is the opposite of the sum of the Factors)
         AreaDouble = AreaPolygon2D(points)
-        ptCentroid.X = Math.Abs(ptCentroid.X / 6 / AreaDouble)
-        ptCentroid.Y = Math.Abs(ptCentroid.Y / 6 / AreaDouble)
+        ptCentroid.X = ptCentroid.X / 6 / -AreaDouble
+        ptCentroid.Y = ptCentroid.Y / 6 / -AreaDouble
         CentroidPolygon2D = ptCentroid
     End Function
 
@@ -1461,7 +1477,7 @@ Public Class clsMath
         intLbound = LBound(points)
         intUbound = UBound(points)
         '
-        If Not FloatEqual(points(intLbound).X, points(intUbound).X) And Not FloatEqual(points(intLbound).Y, points(intUbound).Y) Then
+        If Not (FloatEqual(points(intLbound).X, points(intUbound).X) And FloatEqual(points(intLbound).Y, points(intUbound).Y)) Then
             'NOT A CLOSED POLYGON
             intUbound += 1
             ReDim Preserve points(intUbound)
@@ -1474,13 +1490,13 @@ Public Class clsMath
         intUbound -= 1
         For X = intLbound To intUbound
             Factor = points(X).X * points(X + 1).Y - points(X + 1).X * points(X).Y
-            ptCentroid.X += points(X).X * points(X + 1).X * Factor
-            ptCentroid.Y += points(X).Y * points(X + 1).Y * Factor
+            ptCentroid.X += (points(X).X + points(X + 1).X) * Factor
+            ptCentroid.Y += (points(X).Y + points(X + 1).Y) * Factor
         Next X
-        'GET THE NEW AREA
+        'GET THE NEW AREA (AreaPolygon2D's sign is the opposite of the sum of the Factors)
         AreaDouble = AreaPolygon2D(points)
-        ptCentroid.X = Math.Abs(ptCentroid.X / 6 / AreaDouble)
-        ptCentroid.Y = Math.Abs(ptCentroid.Y / 6 / AreaDouble)
+        ptCentroid.X = ptCentroid.X / 6 / -AreaDouble
+        ptCentroid.Y = ptCentroid.Y / 6 / -AreaDouble
         ptCentroid.Z = 0
         CentroidPolygon2D = ptCentroid
     End Function
@@ -1491,7 +1507,7 @@ Public Class clsMath
         Dim intUbound, X, intLbound As Integer
 
         intLbound = LBound(points)
-        intUbound = UBound(points) - 2
+        intUbound = UBound(points) - 1
 
         For X = intLbound To intUbound
             s += ((points((X + 1)).X - points(X).X) * (points(X + 1).Y + points(X).Y)) / 2
@@ -1505,7 +1521,7 @@ Public Class clsMath
         Dim intLbound, intUbound, X As Integer
 
         intLbound = LBound(points)
-        intUbound = UBound(points) - 2
+        intUbound = UBound(points) - 1
 
         For X = intLbound To intUbound
             s += ((points((X + 1)).X - points(X).X) * (points(X + 1).Y + points(X).Y)) / 2
@@ -1651,7 +1667,7 @@ Public Class clsMath
     ''' </summary>
     Public Function ASec(ByVal Value As Double) As Double
         'RETURN THE ARCSECANT IN RADIANS
-        ASec = If((Math.Abs(Value) <> 1), (PId2 - Math.Atan(1 / Value / (Math.Sqrt(1 - 1 / (Value * Value))))), PIx1 * Math.Sign(Value))
+        ASec = If((Math.Abs(Value) <> 1), (PId2 - Math.Atan(1 / Value / (Math.Sqrt(1 - 1 / (Value * Value))))), PId2 * (1 - Math.Sign(Value)))
     End Function
 
     ''' <summary>
