@@ -56,45 +56,23 @@ Namespace Global.IWshRuntimeLibrary
     End Class
 
     Public Class Files
-        Implements IEnumerable
-        Private ReadOnly mItems As New List(Of File)
+        Inherits List(Of File)
 
         Public Sub New(ByVal FilePaths() As String)
             For Each FilePath As String In FilePaths
-                mItems.Add(New File(FilePath))
+                Add(New File(FilePath))
             Next
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mItems.Count
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mItems.GetEnumerator()
-        End Function
     End Class
 
     Public Class Folders
-        Implements IEnumerable
-        Private ReadOnly mItems As New List(Of Folder)
+        Inherits List(Of Folder)
 
         Public Sub New(ByVal FolderPaths() As String)
             For Each FolderPath As String In FolderPaths
-                mItems.Add(New Folder(FolderPath))
+                Add(New Folder(FolderPath))
             Next
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mItems.Count
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mItems.GetEnumerator()
-        End Function
     End Class
 
     <System.Runtime.InteropServices.ProgId("WScript.Shell")>
