@@ -1443,9 +1443,9 @@ Public Class clsArrays
 
         If (iLen Mod 2 = 0) Then
             iLen = iLen \ 2 + i - 1
-            ' "/" gives a Double, and returning it as Long rounds half to even. A middle pair of 2
+            ' "/" gives a Decimal, and returning it as Long rounds half to even. A middle pair of 2
             ' and 3 gives 2.5 and returns 2, while 1 and 2 gives 1.5 and returns 2.
-            Return (iArray(iLen) + iArray(iLen + 1)) / 2
+            Return (CDec(iArray(iLen)) + iArray(iLen + 1)) / 2
         Else
             iLen = iLen \ 2 + i
             Return iArray(iLen)
@@ -1465,7 +1465,7 @@ Public Class clsArrays
             iLen = iLen \ 2 + i - 1
             ' The Double from "/" is rounded half to even on the way back to Integer. For example,
             ' 3 and 4 give 3.5 and return 4.
-            Return (iArray(iLen) + iArray(iLen + 1)) / 2
+            Return (CDbl(iArray(iLen)) + iArray(iLen + 1)) / 2
         Else
             iLen = iLen \ 2 + i
             Return iArray(iLen)
@@ -1483,7 +1483,7 @@ Public Class clsArrays
 
         If (iLen Mod 2 = 0) Then
             iLen = iLen \ 2 + i - 1
-            Return (iArray(iLen) + iArray(iLen + 1)) / 2
+            Return (CDbl(iArray(iLen)) + iArray(iLen + 1)) / 2
         Else
             iLen = iLen \ 2 + i
             Return iArray(iLen)
@@ -1501,7 +1501,7 @@ Public Class clsArrays
 
         If (iLen Mod 2 = 0) Then
             iLen = iLen \ 2 + i - 1
-            Return (iArray(iLen) + iArray(iLen + 1)) / 2
+            Return (CDbl(iArray(iLen)) + iArray(iLen + 1)) / 2
         Else
             iLen = iLen \ 2 + i
             Return iArray(iLen)

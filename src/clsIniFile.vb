@@ -240,6 +240,8 @@ Public Class clsIniFile
                 'resize the last section
                 ReDim Preserve mySections(iniSectionCount)
             End If
+            'no section was read, so make the header comment index a count here
+            If Not inSection Then headerCommentCount += 1
             'increment sectionCount 1 more time to give it its actual value,
             'ie to tell us the number of total sections, not just maximum index
             iniSectionCount += 1

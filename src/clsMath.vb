@@ -688,7 +688,7 @@ Public Class clsMath
 
         LenAB_CD = AB.X * CD.X + AB.Y * CD.Y + AB.Z * CD.Z
 
-        If LenAB_CD = LenAB * LenCD Then
+        If FloatEqual(LenAB_CD, LenAB * LenCD) Then
             'Then calculate the distance from Line2_End and Line2 Line1_End
             DistanceLineToLine = DistancePointToLine3D(Line2_End, Line1_Start, Line1_End)
         Else
@@ -1140,7 +1140,7 @@ Public Class clsMath
         az = Math.Abs(u.Z)
 
         Select Case True
-            Case ax > ay
+            Case ax > ay And ax > az
                 coord = 1
             Case ay > az
                 coord = 2

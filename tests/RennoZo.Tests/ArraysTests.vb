@@ -20,6 +20,10 @@ Public Class ArraysTests
         Assert.Equal(2.5, Arrays.ArrayAverage({1, 2, 3, 4}))
         Assert.Equal(2.0, Arrays.ArrayStandardDeviation({2.0, 4, 4, 4, 5, 5, 7, 9}))
         Assert.Equal(3, Arrays.ArrayMedian({1, 2, 3, 4, 5}))
+        ' The middle pair is added in a wider type, so it does not overflow the element's type.
+        Assert.Equal(CByte(205), Arrays.ArrayMedian(New Byte() {100, 200, 210, 250}))
+        Assert.Equal(CShort(25000), Arrays.ArrayMedian(New Short() {1, 20000, 30000, 32000}))
+        Assert.Equal(Long.MaxValue - 1, Arrays.ArrayMedian(New Long() {Long.MaxValue - 1, Long.MaxValue}))
         Assert.True(Arrays.IsDimensioned({"a"}))
         Assert.False(Arrays.IsDimensioned(New String() {}))
         Dim First As String = "a", Second As String = "b"

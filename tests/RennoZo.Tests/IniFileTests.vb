@@ -26,4 +26,18 @@ Public Class IniFileTests
                      File.ReadAllLines(FileName))
     End Sub
 
+    <Fact>
+    Public Sub KeepsEveryHeaderCommentOfAFileWithNoSection()
+        Dim FileName As String = Path.Combine(Root, "comments.ini")
+        File.WriteAllLines(FileName, {"; first", "; second"})
+        Dim Ini As New RennoZo.clsIniFile
+
+        Assert.True(Ini.OpenIni(FileName, True))
+        Assert.True(Ini.AddSection({"1"}, {"K"}, "New"))
+        Assert.True(Ini.OpenIni(FileName, False))
+        Assert.True(Ini.WriteIni())
+
+        Assert.Equal({"; first", "; second", "[New]", "K=1"}, File.ReadAllLines(FileName))
+    End Sub
+
 End Class

@@ -47,6 +47,8 @@ Public Class MathTests
         ' Signed as AreaPolygon2D: clockwise in plan is positive.
         Assert.Equal(4.0, Calc.AreaPolygon3D({P3(1, 1, 0), P3(1, 3, 0), P3(3, 3, 0), P3(3, 1, 0), P3(1, 1, 0)}), Precision)
         Assert.Equal(-4.0, Calc.AreaPolygon3D({P3(1, 1, 0), P3(3, 1, 0), P3(3, 3, 0), P3(1, 3, 0), P3(1, 1, 0)}), Precision)
+        ' Tilted along X, so Z is the largest normal component and picks the plan projection.
+        Assert.Equal(111.80339887498948, Calc.AreaPolygon3D({P3(0, 0, 0), P3(0, 10, 0), P3(10, 10, 5), P3(10, 0, 5), P3(0, 0, 0)}), Precision)
     End Sub
 
     <Fact>
@@ -67,6 +69,8 @@ Public Class MathTests
         Assert.Equal(1.0, Calc.DistancePointToLine3D(P3(5, 1, 1), P3(1, 1, 0), P3(3, 1, 0)), Precision)
         Assert.Equal(3.0, Calc.DistanceLineToLine(P3(0, 0, 0), P3(1, 0, 0), P3(0, 0, 3), P3(0, 1, 3)), Precision)
         Assert.Equal(2.0, Calc.DistanceLineToLine(P3(0, 0, 0), P3(1, 0, 0), P3(5, 2, 0), P3(7, 2, 0)), Precision)
+        ' Parallel along a diagonal, where the dot product misses the length product by rounding.
+        Assert.Equal(0.7071067811865476, Calc.DistanceLineToLine(P3(0, 0, 0), P3(1, 1, 0), P3(0, 1, 0), P3(2, 3, 0)), Precision)
     End Sub
 
     <Fact>
