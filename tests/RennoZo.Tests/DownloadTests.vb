@@ -28,11 +28,7 @@ Public Class DownloadTests
 
     <Fact>
     Public Sub InstallByDownloadFetchesAndUnzipsTheCourseThenInstallsIt()
-        For Each Folder As String In {"Interfaces", "Prefs", "Standards", "Users"}
-            MakeFolder("lab/Workspace/" & Folder)
-        Next
-        MakeFolder("lab/Workspace/Projects", "Ustn_VBA.pcf")
-        MakeFolder("lab/MicroStation/VBA/Lab 1")
+        MakeVbaCourse("lab")
         Dim Main = OpenWithVbaChecked()
         Using Zip As New Ionic.Zip.ZipFile
             Zip.AddDirectory(Path.Combine(Root, "lab"))
@@ -46,7 +42,7 @@ Public Class DownloadTests
         Assert.True(File.Exists(Path.Combine(Root, "Workspace/Projects/Ustn_VBA.pcf")))
         Assert.True(File.Exists(Path.Combine(Root, "Workspace/V8iSS3_CyneLia_Startup.cfg")))
         Assert.False(Main.Visible)
-        File.Delete(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory), "CyneLia Training V8iSS3.lnk"))
+        File.Delete(Shortcut)
     End Sub
 
     <Fact>

@@ -4,17 +4,11 @@
 Public Class InstallTests
     Inherits TestBed
 
-    Private ReadOnly Shortcut As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory), "CyneLia Training V8iSS3.lnk")
-
     ''' <summary>A release and a downloads tree holding the workspace, Extras and one course.</summary>
     Private Function Prepare() As RennoZo.frmMain
         RegisterRelease()
         WriteIni(Function(Text) Text.Replace("SUPPLEMENTAL_FOLDERS=" & vbCrLf & "ZIP_FILENAME=Ustn_VBA.zip", "SUPPLEMENTAL_FOLDERS=Cells" & vbCrLf & "ZIP_FILENAME=Ustn_VBA.zip"))
-        For Each Folder As String In {"Interfaces", "Prefs", "Standards", "Users"}
-            MakeFolder("Downloads/CyneLia/Workspace/" & Folder, Folder & ".txt")
-        Next
-        MakeFolder("Downloads/CyneLia/Workspace/Projects", "Ustn_VBA.pcf")
-        MakeFolder("Downloads/CyneLia/MicroStation/VBA/Lab 1")
+        MakeVbaCourse("Downloads/CyneLia")
         MakeFolder("Downloads/CyneLia/MicroStation/Cells", "lab.cel")
         MakeFolder("Downloads/CyneLia/Extras/Standards/Extras", "extra.txt")
         File.Delete(Shortcut)

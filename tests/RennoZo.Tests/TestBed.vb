@@ -10,6 +10,8 @@ Public MustInherit Class TestBed
     ''' <summary>The scratch tree, as a real path ending in "/".</summary>
     Protected ReadOnly Root As String = Path.Combine(Path.GetTempPath(), "rennozo-" & Guid.NewGuid.ToString("N")) & "/"
     Protected ReadOnly IniPath As String = Path.Combine(RennoZo.My.Application.Info.DirectoryPath, "CyneLia_Training.ini")
+    ''' <summary>The desktop shortcut an install for the default release makes.</summary>
+    Protected ReadOnly Shortcut As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory), "CyneLia Training V8iSS3.lnk")
 
     Shared Sub New()
         ' The registry of this test run, read by the program and written by the release stand-in.
@@ -38,6 +40,15 @@ Public MustInherit Class TestBed
         File.WriteAllText(Path.Combine(Folder, FileName), Relative)
         Return Folder
     End Function
+
+    ''' <summary>Makes the workspace folders and the VBA course's project and lab under Parent.</summary>
+    Protected Sub MakeVbaCourse(ByVal Parent As String)
+        For Each Folder As String In {"Interfaces", "Prefs", "Standards", "Users"}
+            MakeFolder(Parent & "/Workspace/" & Folder, Folder & ".txt")
+        Next
+        MakeFolder(Parent & "/Workspace/Projects", "Ustn_VBA.pcf")
+        MakeFolder(Parent & "/MicroStation/VBA/Lab 1")
+    End Sub
 
     Protected Function RegisterRelease(Optional ByVal Name As String = StandIns.MicroStationV8i.DefaultName,
                                        Optional ByVal Version As String = StandIns.MicroStationV8i.DefaultVersion,
