@@ -145,9 +145,8 @@ Public Class clsFilesAndFolders
                         End If
                     End If
                     ' bFileName holds the renamed name at this point, so the recursion copies into
-                    ' the renamed folder. MakeWritable is not passed on, so deeper levels use its
-                    ' default of True. The nested result is not checked.
-                    CopyFolder(FolderPaths(I), Path.Combine(outPath, bFileName), oldName, newName)
+                    ' the renamed folder. A failure below ends this copy with False too.
+                    If Not CopyFolder(FolderPaths(I), Path.Combine(outPath, bFileName), oldName, newName, MakeWritable) Then Exit Function
                 Next I
                 outVal = True
             End If
@@ -196,7 +195,7 @@ Public Class clsFilesAndFolders
                     bFileName = GetFolderFromPath(FolderPaths(I))
                     newPath = Path.Combine(outPath, bFileName)
                     Directory.CreateDirectory(newPath)
-                    CopyFolder(FolderPaths(I), Path.Combine(outPath, bFileName))
+                    If Not CopyFolder(FolderPaths(I), Path.Combine(outPath, bFileName)) Then Exit Function
                 Next I
                 outVal = True
             End If

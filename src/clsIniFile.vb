@@ -135,7 +135,8 @@ Public Class clsIniFile
                 ' Trimming lets indented comment lines be recognised, but every stored line loses
                 ' its outer spaces and is written back trimmed.
                 s = tsIn.ReadLine.Trim
-                Select Case IsCommentLine(s)
+                ' A key line before the first section is kept with the header comments.
+                Select Case IsCommentLine(s) Or (Not inSection And Left(s, 1) <> "[")
                     Case True
                         ' Comment and blank lines inside a section are kept as entries whose
                         ' KeyName is the whole line and whose KeyValue is empty. WriteIni writes
@@ -245,12 +246,13 @@ Public Class clsIniFile
             'increment sectionCount 1 more time to give it its actual value,
             'ie to tell us the number of total sections, not just maximum index
             iniSectionCount += 1
-            ' The reader is closed here only when the loop finishes. Reply is True only when
-            ' reading and closing both succeed.
+            ' The reader is closed here when the loop finishes, and in the Catch after an error.
+            ' Reply is True only when reading and closing both succeed.
             reply = CloseIni(True)
         Catch ex As Exception
             ' Errors are shown to the user in a message box, and the function returns False.
             MsgBox("ReadIni Exception: " & ex.Message)
+            CloseIni(True)
         End Try
         Return reply
     End Function

@@ -190,18 +190,19 @@ Public Class clsMath
             intDeg += 1
         End If
 
-        ' The sign goes on the degrees only, since minutes and seconds are built from the absolute
-        ' value.
+        ' The sign goes before the degrees, since minutes and seconds are built from the absolute
+        ' value. As text it stays even when the degrees are 0.
+        Dim strSign As String = ""
         If inValue < 0 Then
-            intDeg *= -1
+            strSign = "-"
         End If
 
         If UseDegreeSymbol Then
             ' Chr(176) is the degree sign in Windows-1252. Numbers are converted with the current
             ' culture, so the decimal separator of the seconds follows it.
-            DecimalDegreesToDMS = intDeg & Chr(176) & " " & intMin & "' " & sngSecs & """"
+            DecimalDegreesToDMS = strSign & intDeg & Chr(176) & " " & intMin & "' " & sngSecs & """"
         Else
-            DecimalDegreesToDMS = intDeg & "^ " & intMin & "' " & sngSecs & """"
+            DecimalDegreesToDMS = strSign & intDeg & "^ " & intMin & "' " & sngSecs & """"
         End If
     End Function
 
@@ -491,9 +492,8 @@ Public Class clsMath
         For X = intLbound To intUbound
             'CALCULATE DISTANCE FROM POINT TO CURRENT LINE SEGMENT
             lngPresentDistance = DistancePointToLine2D(TestPt, LinePts(X), LinePts(X + 1), intShortestIntPoint)
-            ' The -1 from a degenerate segment is skipped, and so is any segment the point lies on
-            ' within ZERO.
-            If lngPresentDistance >= ZERO Then
+            ' The -1 from a degenerate segment is skipped. A point on a segment gives 0.
+            If lngPresentDistance >= 0 Then
                 'IFF A DISTANCE EXISTS, USE IT
                 lngShortestDistance = Math.Min(lngLowestDistance, lngPresentDistance) 'ensure assignment of lowest value
                 ' The strict comparison keeps the earlier segment when two distances tie.
@@ -535,7 +535,7 @@ Public Class clsMath
         For X = intLbound To intUbound
             'CALCULATE DISTANCE FROM POINT TO CURRENT LINE SEGMENT
             lngPresentDistance = DistancePointToLine2D(ptTest, aryPt2D(X), aryPt2D(X + 1), intShortestIntPoint)
-            If lngPresentDistance >= ZERO Then
+            If lngPresentDistance >= 0 Then
                 'IFF A DISTANCE EXISTS, USE IT
                 lngShortestDistance = Math.Min(lngLowestDistance, lngPresentDistance) 'ensure assignment of lowest value
                 If lngShortestDistance < lngLowestDistance Then

@@ -392,6 +392,7 @@ Public Class clsTrainingInstalls
             MyFile.Close()
             WriteConfig = True
         Catch myEx
+            MsgBox("Cannot write configuration file" & vbNewLine & OutFile & vbNewLine & myEx.Message, MsgBoxStyle.Exclamation, My.Application.Info.Title)
             WriteConfig = False
             Exit Function
         End Try

@@ -23,11 +23,11 @@ Public Class clsWebZip
             If LCase(Left(strURL, 7)) <> "mailto:" Then strURL = "mailto:" & strURL
 
             If Subject <> "" Then
-                strURL &= "?subject=" & Subject
+                strURL &= "?subject=" & Uri.EscapeDataString(Subject)
             End If
             If Body <> "" Then
                 strURL &= IIf(Subject = "", "?", "&")
-                strURL &= "body=" & Body
+                strURL &= "body=" & Uri.EscapeDataString(Body)
             End If
 
             Process.Start(strURL)
@@ -41,10 +41,11 @@ Public Class clsWebZip
 
     Public Function DownloadFile(ByVal baseURLAddress As String, ByVal fileName As String, ByVal outPath As String) As Boolean
         Try
-            Dim WebClient As New Net.WebClient
-            WebClient.BaseAddress = baseURLAddress
-            ' fileName is resolved against BaseAddress.
-            WebClient.DownloadFile(fileName, outPath)
+            Using WebClient As New Net.WebClient
+                WebClient.BaseAddress = baseURLAddress
+                ' fileName is resolved against BaseAddress.
+                WebClient.DownloadFile(fileName, outPath)
+            End Using
             ' Success means the file exists at outPath. Errors return False with no message.
             Return File.Exists(outPath)
         Catch ex As Exception
@@ -54,8 +55,9 @@ Public Class clsWebZip
 
     Public Function DownloadFile(ByVal inFileURL As String, ByVal outFilePath As String) As Boolean
         Try
-            Dim myWebClient As New Net.WebClient
-            myWebClient.DownloadFile(inFileURL, outFilePath)
+            Using myWebClient As New Net.WebClient
+                myWebClient.DownloadFile(inFileURL, outFilePath)
+            End Using
             Return File.Exists(outFilePath)
         Catch ex As Exception
             Return False

@@ -51,6 +51,10 @@ Public Class ArraysTests
         Assert.Equal(3, Arrays.RemoveDuplicates(Numbers))
         Assert.Equal({1, 2, 3}, Numbers)
 
+        Dim Longs() As Long = {7, 7, 8}
+        Assert.Equal(2, Arrays.RemoveDuplicates(Longs))
+        Assert.Equal({7L, 8L}, Longs)
+
         Dim Texts() As String = {"b", "a", "b"}
         Assert.Equal(2, Arrays.RemoveDuplicates(Texts))
         Assert.Equal({"b", "a"}, Texts)

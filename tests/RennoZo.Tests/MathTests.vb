@@ -27,6 +27,8 @@ Public Class MathTests
         Assert.Equal("1,1", Crossing.X & "," & Crossing.Y)
         Assert.Equal(LineSide.Left, Calc.WhatSideIsPointOn(P2(0, 0), P2(1, 0), P2(0, 1)))
         Assert.True(Calc.IsPointInPolygon2D({P2(0, 0), P2(4, 0), P2(4, 4), P2(0, 4)}, P2(1, 1)))
+        Dim Nearest As pt2D, Side As LineSide
+        Assert.Equal(0.0, Calc.DistancePointToLineString2D(P2(1, 0), {P2(0, 0), P2(2, 0), P2(2, 2)}, Nearest, Side))
         Assert.Equal(4.0, Calc.PerimeterPolygon({P2(0, 0), P2(1, 0), P2(1, 1), P2(0, 1)}))
         Assert.Equal(0.4, Calc.SlopeOfLine3D(P3(0, 0, 0), P3(3, 4, 2)), Precision)
     End Sub
