@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 12: clsArrays and clsSort.
+''' clsArrays and clsSort.
 ''' </summary>
 Public Class ArraysTests
 

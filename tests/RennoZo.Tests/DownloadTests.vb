@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 5: Install by download, from the lab-files server stand-in reached through the proxy setting.
+''' Install by download, from the lab-files server stand-in reached through the proxy setting.
 ''' </summary>
 Public Class DownloadTests
     Inherits TestBed

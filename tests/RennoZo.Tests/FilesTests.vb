@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 9 and 10: clsFilesAndFolders copies, lists and creates folders and splits paths;
+''' clsFilesAndFolders copies, lists and creates folders and splits paths;
 ''' clsFileSearch lists a tree's files with their folders and a folder's direct subfolders.
 ''' </summary>
 Public Class FilesTests

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 8: clsIniFile reads a settings file, looks keys up, updates and adds keys and sections, and
+''' clsIniFile reads a settings file, looks keys up, updates and adds keys and sections, and
 ''' writes it back.
 ''' </summary>
 Public Class IniFileTests

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 4: Install from the downloads folder, through frmMain's Install button.
+''' Install from the downloads folder, through frmMain's Install button.
 ''' </summary>
 Public Class InstallTests
     Inherits TestBed

@@ -1,7 +1,7 @@
 Imports RennoZo.clsMath
 
 ''' <summary>
-''' Job 13: clsMath's measures, angles and geometry.
+''' clsMath's measures, angles and geometry.
 ''' </summary>
 Public Class MathTests
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 1 to 3: the main window's start, course selection and download toggle.
+''' The main window's start, course selection and download toggle.
 ''' </summary>
 Public Class StartTests
     Inherits TestBed

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 6 and the releases behind it: clsBentley's filter and path checks, and choosing a release in
+''' The installed releases: clsBentley's filter and path checks, and choosing a release in
 ''' the installed versions window.
 ''' </summary>
 Public Class VersionsTests

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 11: clsWebZip creates a zip, adds files and unzips, refusing an archive with an entry that
+''' clsWebZip creates a zip, adds files and unzips, refusing an archive with an entry that
 ''' leaves the folder. Download and unzip run in DownloadTests.
 ''' </summary>
 Public Class WebZipTests
