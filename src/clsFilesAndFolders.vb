@@ -84,7 +84,7 @@ Public Class clsFilesAndFolders
         Dim FilePaths() As String
         Dim FolderPaths() As String
         Dim bRename As Boolean
-        Dim bFileName As String
+        Dim FileName As String
         Try
             If Directory.Exists(inPath) Then
 
@@ -107,24 +107,24 @@ Public Class clsFilesAndFolders
                 UB = UBound(FilePaths)
 
                 For I = LB To UB
-                    bFileName = GetFolderFromPath(FilePaths(I))
+                    FileName = GetFolderFromPath(FilePaths(I))
                     ' Existing files at the destination are overwritten.
-                    File.Copy(FilePaths(I), Path.Combine(outPath, bFileName), True)
+                    File.Copy(FilePaths(I), Path.Combine(outPath, FileName), True)
                     If MakeWritable Then
-                        SetReadOnly(Path.Combine(outPath, bFileName), False)
+                        SetReadOnly(Path.Combine(outPath, FileName), False)
                     End If
                     'do file rename
                     If bRename Then
                         ' The rename decision uses the name without extension, so oldName
                         ' appearing only in the extension does not trigger it. Example: oldName
                         ' "Course", newName "Safety" turns "Course.doc" into "Safety.doc".
-                        bFileName = GetBaseName(FilePaths(I))
-                        If bFileName.Contains(oldName) Then
-                            bFileName = Path.Combine(outPath, GetFolderFromPath(FilePaths(I)))
+                        FileName = GetBaseName(FilePaths(I))
+                        If FileName.Contains(oldName) Then
+                            FileName = Path.Combine(outPath, GetFolderFromPath(FilePaths(I)))
                             newPath = Path.Combine(outPath, GetFolderFromPath(FilePaths(I)).Replace(oldName, newName))
                             ' File.Move throws if a file with the new name is already there. The
                             ' Catch then ends the whole copy with False.
-                            File.Move(bFileName, newPath)
+                            File.Move(FileName, newPath)
                         End If
                     End If
                 Next I
@@ -132,21 +132,21 @@ Public Class clsFilesAndFolders
                 LB = LBound(FolderPaths)
                 UB = UBound(FolderPaths)
                 For I = LB To UB
-                    bFileName = GetFolderFromPath(FolderPaths(I))
-                    newPath = Path.Combine(outPath, bFileName)
+                    FileName = GetFolderFromPath(FolderPaths(I))
+                    newPath = Path.Combine(outPath, FileName)
                     ' The folder is created under its template name first and moved to the new
                     ' name afterwards.
                     Directory.CreateDirectory(newPath)
                     If bRename Then  'do folder rename
-                        If bFileName.Contains(oldName) Then       'Only rename folders that have the old name, rather than just any folder!
-                            bFileName = bFileName.Replace(oldName, newName)
-                            newPath2 = Path.Combine(outPath, bFileName)
+                        If FileName.Contains(oldName) Then       'Only rename folders that have the old name, rather than just any folder!
+                            FileName = FileName.Replace(oldName, newName)
+                            newPath2 = Path.Combine(outPath, FileName)
                             Directory.Move(newPath, newPath2)
                         End If
                     End If
-                    ' bFileName holds the renamed name at this point, so the recursion copies into
+                    ' FileName holds the renamed name at this point, so the recursion copies into
                     ' the renamed folder. A failure below ends this copy with False too.
-                    If Not CopyFolder(FolderPaths(I), Path.Combine(outPath, bFileName), oldName, newName, MakeWritable) Then Exit Function
+                    If Not CopyFolder(FolderPaths(I), Path.Combine(outPath, FileName), oldName, newName, MakeWritable) Then Exit Function
                 Next I
                 outVal = True
             End If
@@ -182,20 +182,20 @@ Public Class clsFilesAndFolders
                 FolderPaths = Directory.GetDirectories(inPath)
                 LB = LBound(FilePaths)
                 UB = UBound(FilePaths)
-                Dim bFileName As String
+                Dim FileName As String
 
                 For I = LB To UB
-                    bFileName = GetFolderFromPath(FilePaths(I))
-                    File.Copy(FilePaths(I), Path.Combine(outPath, bFileName), True)
+                    FileName = GetFolderFromPath(FilePaths(I))
+                    File.Copy(FilePaths(I), Path.Combine(outPath, FileName), True)
                 Next I
 
                 LB = LBound(FolderPaths)
                 UB = UBound(FolderPaths)
                 For I = LB To UB
-                    bFileName = GetFolderFromPath(FolderPaths(I))
-                    newPath = Path.Combine(outPath, bFileName)
+                    FileName = GetFolderFromPath(FolderPaths(I))
+                    newPath = Path.Combine(outPath, FileName)
                     Directory.CreateDirectory(newPath)
-                    If Not CopyFolder(FolderPaths(I), Path.Combine(outPath, bFileName)) Then Exit Function
+                    If Not CopyFolder(FolderPaths(I), Path.Combine(outPath, FileName)) Then Exit Function
                 Next I
                 outVal = True
             End If

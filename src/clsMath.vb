@@ -173,21 +173,21 @@ Public Class clsMath
     ''' </summary>
     Public Function DecimalDegreesToDMS(ByVal inValue As Double, Optional ByVal UseDegreeSymbol As Boolean = True) As String
         'CONVERT DECIMAL-DEGREES TO DMS (RETURNED AS FORMATTED STRING)
-        Dim intDeg As Double = RoundToNearestNumber(Math.Abs(inValue), 1, False, True)
-        Dim sngWork As Double = (Math.Abs(inValue) - intDeg) * 60
-        Dim intMin As Double = RoundToNearestNumber(sngWork, 1, False, True)
+        Dim dblDeg As Double = RoundToNearestNumber(Math.Abs(inValue), 1, False, True)
+        Dim dblWork As Double = (Math.Abs(inValue) - dblDeg) * 60
+        Dim dblMin As Double = RoundToNearestNumber(dblWork, 1, False, True)
         ' Seconds are rounded to two decimals, which can yield exactly 60. The carries below fold
         ' that into minutes and degrees.
-        Dim sngSecs As Double = Math.Round(((sngWork - intMin) * 60), 2)
+        Dim dblSecs As Double = Math.Round(((dblWork - dblMin) * 60), 2)
 
-        If sngSecs >= 60 Then
-            sngSecs -= 60
-            intMin += 1
+        If dblSecs >= 60 Then
+            dblSecs -= 60
+            dblMin += 1
         End If
 
-        If intMin >= 60 Then
-            intMin -= 60
-            intDeg += 1
+        If dblMin >= 60 Then
+            dblMin -= 60
+            dblDeg += 1
         End If
 
         ' The sign goes before the degrees, since minutes and seconds are built from the absolute
@@ -200,9 +200,9 @@ Public Class clsMath
         If UseDegreeSymbol Then
             ' Chr(176) is the degree sign in Windows-1252. Numbers are converted with the current
             ' culture, so the decimal separator of the seconds follows it.
-            DecimalDegreesToDMS = strSign & intDeg & Chr(176) & " " & intMin & "' " & sngSecs & """"
+            DecimalDegreesToDMS = strSign & dblDeg & Chr(176) & " " & dblMin & "' " & dblSecs & """"
         Else
-            DecimalDegreesToDMS = strSign & intDeg & "^ " & intMin & "' " & sngSecs & """"
+            DecimalDegreesToDMS = strSign & dblDeg & "^ " & dblMin & "' " & dblSecs & """"
         End If
     End Function
 
@@ -481,32 +481,32 @@ Public Class clsMath
         Dim X As Integer
         Dim intLbound As Integer = LBound(LinePts)
         Dim intUbound As Integer = (UBound(LinePts) - 1)
-        Dim lngPresentDistance As Double
+        Dim dblPresentDistance As Double
         ' If no segment qualifies, this start value is returned and intPoint is left as the caller
         ' passed it.
-        Dim lngLowestDistance As Double = MIN_START
-        Dim lngShortestDistance As Double
-        Dim intShortestIntPoint As pt2D
+        Dim dblLowestDistance As Double = MIN_START
+        Dim dblShortestDistance As Double
+        Dim ptShortestIntPoint As pt2D
         Dim WhichSide As LineSide = WhatSideIsPointOn(LinePts(intLbound), LinePts(intLbound + 1), TestPt)
 
         For X = intLbound To intUbound
             'CALCULATE DISTANCE FROM POINT TO CURRENT LINE SEGMENT
-            lngPresentDistance = DistancePointToLine2D(TestPt, LinePts(X), LinePts(X + 1), intShortestIntPoint)
+            dblPresentDistance = DistancePointToLine2D(TestPt, LinePts(X), LinePts(X + 1), ptShortestIntPoint)
             ' The -1 from a degenerate segment is skipped. A point on a segment gives 0.
-            If lngPresentDistance >= 0 Then
+            If dblPresentDistance >= 0 Then
                 'IFF A DISTANCE EXISTS, USE IT
-                lngShortestDistance = Math.Min(lngLowestDistance, lngPresentDistance) 'ensure assignment of lowest value
+                dblShortestDistance = Math.Min(dblLowestDistance, dblPresentDistance) 'ensure assignment of lowest value
                 ' The strict comparison keeps the earlier segment when two distances tie.
-                If lngShortestDistance < lngLowestDistance Then
-                    lngLowestDistance = lngShortestDistance
-                    intPoint = intShortestIntPoint
+                If dblShortestDistance < dblLowestDistance Then
+                    dblLowestDistance = dblShortestDistance
+                    intPoint = ptShortestIntPoint
                     WhichSide = WhatSideIsPointOn(LinePts(X), LinePts(X + 1), TestPt)
                 End If
             End If
         Next
         '
         WhatSide = WhichSide
-        DistancePointToLineString2D = lngLowestDistance
+        DistancePointToLineString2D = dblLowestDistance
     End Function
 
     ''' <summary>
@@ -526,29 +526,29 @@ Public Class clsMath
         intUbound -= 1
         Dim ptTest As pt2D = ConvertPt3dToPt2d(TestPt)
         '
-        Dim lngPresentDistance As Double
-        Dim lngLowestDistance As Double = MIN_START
-        Dim lngShortestDistance As Double
-        Dim intShortestIntPoint As pt2D
+        Dim dblPresentDistance As Double
+        Dim dblLowestDistance As Double = MIN_START
+        Dim dblShortestDistance As Double
+        Dim ptShortestIntPoint As pt2D
         Dim WhichSide As LineSide = WhatSideIsPointOn(aryPt2D(intLbound), aryPt2D(intLbound + 1), ptTest)
         '
         For X = intLbound To intUbound
             'CALCULATE DISTANCE FROM POINT TO CURRENT LINE SEGMENT
-            lngPresentDistance = DistancePointToLine2D(ptTest, aryPt2D(X), aryPt2D(X + 1), intShortestIntPoint)
-            If lngPresentDistance >= 0 Then
+            dblPresentDistance = DistancePointToLine2D(ptTest, aryPt2D(X), aryPt2D(X + 1), ptShortestIntPoint)
+            If dblPresentDistance >= 0 Then
                 'IFF A DISTANCE EXISTS, USE IT
-                lngShortestDistance = Math.Min(lngLowestDistance, lngPresentDistance) 'ensure assignment of lowest value
-                If lngShortestDistance < lngLowestDistance Then
-                    lngLowestDistance = lngShortestDistance
+                dblShortestDistance = Math.Min(dblLowestDistance, dblPresentDistance) 'ensure assignment of lowest value
+                If dblShortestDistance < dblLowestDistance Then
+                    dblLowestDistance = dblShortestDistance
                     ' The nearest point comes back with Z = 0.
-                    intPoint = ConvertPt2dToPt3d(intShortestIntPoint, 0)
+                    intPoint = ConvertPt2dToPt3d(ptShortestIntPoint, 0)
                     WhichSide = WhatSideIsPointOn(aryPt2D(X), aryPt2D(X + 1), ptTest)
                 End If
             End If
         Next
         '
         WhatSide = WhichSide
-        DistancePointToLineString2D = lngLowestDistance
+        DistancePointToLineString2D = dblLowestDistance
     End Function
 
     ''' <summary>
@@ -1192,12 +1192,12 @@ Public Class clsMath
         RangeLineString2D(points, Range_Hi, Range_Lo)
 
         'CALCULATE HI POINT AND LO POINT RELATIVE TO RANGE
-        dblHiDiff = DistanceBetweenPoints2D(points(0), Range_Lo)
-        dblLoDiff = DistanceBetweenPoints2D(points(0), Range_Hi)
+        dblLoDiff = DistanceBetweenPoints2D(points(0), Range_Lo)
+        dblHiDiff = DistanceBetweenPoints2D(points(0), Range_Hi)
 
         'IF LOW POINT IS CLOSEST TO PTS(0) THEN RETURN LOW-HIGH
         'OTHERWISE RETURN HIGH-LOW
-        If dblHiDiff <= dblLoDiff Then
+        If dblLoDiff <= dblHiDiff Then
             LineStringOrientation2D = LineOrientation.LowToHigh
         Else
             LineStringOrientation2D = LineOrientation.HighToLow
@@ -1215,12 +1215,12 @@ Public Class clsMath
         RangeLineString2D(points, Range_Hi, Range_Lo)
 
         'CALCULATE HI POINT AND LO POINT RELATIVE TO RANGE
-        dblHiDiff = DistanceBetweenPoints2D(points(0), Range_Lo)
-        dblLoDiff = DistanceBetweenPoints2D(points(0), Range_Hi)
+        dblLoDiff = DistanceBetweenPoints2D(points(0), Range_Lo)
+        dblHiDiff = DistanceBetweenPoints2D(points(0), Range_Hi)
 
         'IF LOW POINT IS CLOSEST TO PTS(0) THEN RETURN LOW-HIGH
         'OTHERWISE RETURN HIGH-LOW
-        If dblHiDiff <= dblLoDiff Then
+        If dblLoDiff <= dblHiDiff Then
             LineStringOrientation2D = LineOrientation.LowToHigh
         Else
             LineStringOrientation2D = LineOrientation.HighToLow
@@ -1241,12 +1241,12 @@ Public Class clsMath
         RangeLineString3D(points, Range_Hi, Range_Lo)
 
         'CALCULATE HI POINT AND LO POINT RELATIVE TO RANGE
-        dblHiDiff = DistanceBetweenPoints2D(points(0), Range_Lo)
-        dblLoDiff = DistanceBetweenPoints2D(points(0), Range_Hi)
+        dblLoDiff = DistanceBetweenPoints2D(points(0), Range_Lo)
+        dblHiDiff = DistanceBetweenPoints2D(points(0), Range_Hi)
 
         'IF LOW POINT IS CLOSEST TO PTS(0) THEN RETURN LOW-HIGH
         'OTHERWISE RETURN HIGH-LOW
-        If dblHiDiff <= dblLoDiff Then
+        If dblLoDiff <= dblHiDiff Then
             LineStringOrientation3D = LineOrientation.LowToHigh
         Else
             LineStringOrientation3D = LineOrientation.HighToLow
@@ -1264,12 +1264,12 @@ Public Class clsMath
         RangeLine2D(ptStart, ptEnd, Range_Hi, Range_Lo)
 
         'CALCULATE HI POINT AND LO POINT RELATIVE TO RANGE
-        dblHiDiff = DistanceBetweenPoints2D(ptStart, Range_Lo)
-        dblLoDiff = DistanceBetweenPoints2D(ptStart, Range_Hi)
+        dblLoDiff = DistanceBetweenPoints2D(ptStart, Range_Lo)
+        dblHiDiff = DistanceBetweenPoints2D(ptStart, Range_Hi)
 
         'IF LOW POINT IS CLOSEST TO PTS(0) THEN RETURN LOW-HIGH
         'OTHERWISE RETURN HIGH-LOW
-        If dblHiDiff <= dblLoDiff Then
+        If dblLoDiff <= dblHiDiff Then
             LineOrientation2D = LineOrientation.LowToHigh
         Else
             LineOrientation2D = LineOrientation.HighToLow
@@ -1287,12 +1287,12 @@ Public Class clsMath
         RangeLine2D(ptStart, ptEnd, Range_Hi, Range_Lo)
 
         'CALCULATE HI POINT AND LO POINT RELATIVE TO RANGE
-        dblHiDiff = DistanceBetweenPoints2D(ptStart, Range_Lo)
-        dblLoDiff = DistanceBetweenPoints2D(ptStart, Range_Hi)
+        dblLoDiff = DistanceBetweenPoints2D(ptStart, Range_Lo)
+        dblHiDiff = DistanceBetweenPoints2D(ptStart, Range_Hi)
 
         'IF LOW POINT IS CLOSEST TO PTS(0) THEN RETURN LOW-HIGH
         'OTHERWISE RETURN HIGH-LOW
-        If dblHiDiff <= dblLoDiff Then
+        If dblLoDiff <= dblHiDiff Then
             LineOrientation2D = LineOrientation.LowToHigh
         Else
             LineOrientation2D = LineOrientation.HighToLow
@@ -1313,12 +1313,12 @@ Public Class clsMath
         RangeLine3D(ptStart, ptEnd, Range_Hi, Range_Lo)
 
         'CALCULATE HI POINT AND LO POINT RELATIVE TO RANGE
-        dblHiDiff = DistanceBetweenPoints2D(ptStart, Range_Lo)
-        dblLoDiff = DistanceBetweenPoints2D(ptStart, Range_Hi)
+        dblLoDiff = DistanceBetweenPoints2D(ptStart, Range_Lo)
+        dblHiDiff = DistanceBetweenPoints2D(ptStart, Range_Hi)
 
         'IF LOW POINT IS CLOSEST TO PTS(0) THEN RETURN LOW-HIGH
         'OTHERWISE RETURN HIGH-LOW
-        If dblHiDiff <= dblLoDiff Then
+        If dblLoDiff <= dblHiDiff Then
             LineOrientation3D = LineOrientation.LowToHigh
         Else
             LineOrientation3D = LineOrientation.HighToLow
@@ -1557,17 +1557,17 @@ Public Class clsMath
         Dim intLbound As Integer = LBound(points)
         Dim intUbound As Integer = UBound(points) - 1
 
-        Dim lngReturn As Double = 0.0
+        Dim dblReturn As Double = 0.0
         For X = intLbound To intUbound
-            lngReturn += DistanceBetweenPoints2D(points(X), points(X + 1))
+            dblReturn += DistanceBetweenPoints2D(points(X), points(X + 1))
         Next
 
         'ACCOUNT FOR NON-CLOSED POLYGON
         If Not IsPointArrayClosed(points, False) Then
-            lngReturn += DistanceBetweenPoints2D(points(intUbound + 1), points(intLbound))
+            dblReturn += DistanceBetweenPoints2D(points(intUbound + 1), points(intLbound))
         End If
 
-        PerimeterPolygon = lngReturn
+        PerimeterPolygon = dblReturn
 
     End Function
 
@@ -1577,12 +1577,12 @@ Public Class clsMath
         Dim intLbound As Long = LBound(Sides)
         Dim intUbound As Long = UBound(Sides)
 
-        Dim lngReturn As Double = 0.0
+        Dim dblReturn As Double = 0.0
         For X = intLbound To intUbound
-            lngReturn += Sides(CInt(X))
+            dblReturn += Sides(CInt(X))
         Next
 
-        PerimeterPolygon = lngReturn
+        PerimeterPolygon = dblReturn
 
     End Function
 
@@ -1983,21 +1983,21 @@ Public Class clsMath
     ''' <summary>
     ''' The lines are infinite, so the parameter a is not limited to 0..1, unlike in
     ''' SegmentsIntersect. ptIntersect is written only on success. (0,0)-(2,2) with (0,2)-(2,0)
-    ''' gives Delete_ = -8, Alpha = -4, a = 0.5 and the point (1,1).
+    ''' gives Denominator = -8, Alpha = -4, a = 0.5 and the point (1,1).
     ''' </summary>
     Public Function GetIntersectionPoint2D(ByVal Line1Pt1 As pt2D, ByVal Line1Pt2 As pt2D, ByVal Line2Pt1 As pt2D, ByVal Line2Pt2 As pt2D, ByRef ptIntersect As pt2D) As Boolean
         'CALCULATE THE INTERSECTION POINT OF TWO INFINITE LONG LINES, IF NO INTERSECT, FN RETURNS FALSE
-        Dim Delete_ As Double
+        Dim Denominator As Double
         Dim Alpha As Double
         Dim AB As Double
         GetIntersectionPoint2D = False
 
         ' Cross product of the two direction vectors. The ZERO test is on this product, so it
         ' depends on the line lengths as well as the angle.
-        Delete_ = ((Line2Pt2.Y - Line2Pt1.Y) * (Line1Pt2.X - Line1Pt1.X)) - ((Line2Pt2.X - Line2Pt1.X) * (Line1Pt2.Y - Line1Pt1.Y))
+        Denominator = ((Line2Pt2.Y - Line2Pt1.Y) * (Line1Pt2.X - Line1Pt1.X)) - ((Line2Pt2.X - Line2Pt1.X) * (Line1Pt2.Y - Line1Pt1.Y))
 
         'If lines are parallel then there's no intersection
-        If IsZero(Delete_, ZERO) Then
+        If IsZero(Denominator, ZERO) Then
             Exit Function
         End If
 
@@ -2009,8 +2009,8 @@ Public Class clsMath
             Exit Function
         End If
 
-        Dim a As Double = Alpha / Delete_
-        Dim b As Double = AB / Delete_
+        Dim a As Double = Alpha / Denominator
+        Dim b As Double = AB / Denominator
         ptIntersect.X = Line1Pt1.X + a * (Line1Pt2.X - Line1Pt1.X)
         ptIntersect.Y = Line1Pt1.Y + a * (Line1Pt2.Y - Line1Pt1.Y)
         GetIntersectionPoint2D = True

@@ -78,7 +78,7 @@ Public Class clsTrainingInstalls
     End Sub
 
     Private Function InitClasses() As Boolean
-        Dim lngI As Integer
+        Dim intI As Integer
         Dim strKeyName As String
         Dim strTemp As String
         mIni = New clsIniFile
@@ -98,9 +98,9 @@ Public Class clsTrainingInstalls
 
         mCoursesAvailable = 0
         ReDim mMyCourses(mMAX_COURSEID)
-        For lngI = 1 To mMAX_COURSEID
+        For intI = 1 To mMAX_COURSEID
             strKeyName = ""
-            Select Case lngI
+            Select Case intI
                 Case CourseID.idIR_Advanced
                     strKeyName = "IR_Advanced"
                 Case CourseID.idIR_Intermediate
@@ -155,8 +155,8 @@ Public Class clsTrainingInstalls
                     strKeyName = "Ustn_Descartes"
             End Select
             If VB.Len(strKeyName) > 0 Then
-                With mMyCourses(lngI)
-                    .ID = lngI
+                With mMyCourses(intI)
+                    .ID = intI
                     .ClassName = mIni.GetKeyValue("CLASS_NAME", strKeyName)
                     .ConfigInterface = mIni.GetKeyValue("CONFIG_INTERFACE", strKeyName)
                     .ConfigProject = mIni.GetKeyValue("CONFIG_PROJECT", strKeyName)
