@@ -86,7 +86,6 @@ Public Class clsFileSearch
         '---------------------------------------------------------------------------
         Dim lngNumsub As Long   'running tab of the total num of subs
         Dim lngPpntr As Long    'the pointer that indicates the current sub path being searched
-        Dim lngPptrs() As Long 'the pointer value for each fnames
 
         If Not objFSO.FolderExists(strPARENT) Then Exit Sub
 
@@ -97,8 +96,6 @@ Public Class clsFileSearch
 
         ReDim strPaths(0)
         strPaths(0) = RemoveBACKSLASH(strPARENT)
-
-        ReDim lngPptrs(0)
 
         objFolders = objFSO.GetFolder(strPaths(lngPpntr)).SubFolders
 

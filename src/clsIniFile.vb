@@ -111,18 +111,16 @@ Public Class clsIniFile
     Private Function ReadIni() As Boolean
         Dim reply As Boolean = False
         Dim inSection As Boolean
-        Dim i, j As Integer
+        Dim j As Integer
         Dim s As String
         Dim kvArray() As String
         ' ReDim x(50) makes 51 slots, so each array starts with one slot more than the constant.
         Dim curSectionSize As Integer = INI_SECTIONS
         Dim curKeySize As Integer = INI_KEYS
         Dim curCommentSize As Integer = INI_COMMENTS
-        Dim sectionKeyCount As Integer
         ' The counters start at -1 and hold the last filled index while reading. Each is raised by
         ' one at the end of its phase so that it becomes a count.
         iniSectionCount = -1
-        sectionKeyCount = -1
         j = -1
         inSection = False
         'initial size of headerComments
@@ -337,8 +335,7 @@ Public Class clsIniFile
     'method to get a ini Key value
     Public Function GetKeyValue(ByVal keyNm As String, ByVal sectionNm As String) As String
         ' Passing the private fields ByRef lets a found key update SectionID and KeyID directly.
-        Dim reply As String = GetKeyValue(keyNm, sectionNm, mvarSectionID, mvarKeyID)
-        Return reply
+        Return GetKeyValue(keyNm, sectionNm, mvarSectionID, mvarKeyID)
     End Function
     'Get/Let methods for internal private variables
     Public Property FileName() As String
@@ -506,8 +503,7 @@ Public Class clsIniFile
     'same as previous method, but uses internal variables
     'for passed ByRef variables
     Public Function UpdateKeyValue(ByVal KeyVal As String, ByVal KeyNm As String, ByVal SectionNm As String) As Boolean
-        Dim reply As Boolean = UpdateKeyValue(KeyVal, KeyNm, SectionNm, mvarSectionID, mvarKeyID)
-        Return reply
+        Return UpdateKeyValue(KeyVal, KeyNm, SectionNm, mvarSectionID, mvarKeyID)
     End Function
     'method to update a known key value
     Public Function UpdateKeyValue(ByVal KeyVal As String, ByVal KeyNm As String, ByVal iSectionID As Integer) As Boolean
@@ -589,8 +585,7 @@ Public Class clsIniFile
     End Function
     'overloaded version of previous function using internal variables
     Public Function AddKeyValue(ByVal KeyVal As String, ByVal KeyNm As String, ByVal SectionNm As String) As Boolean
-        Dim reply As Boolean = AddKeyValue(KeyVal, KeyNm, SectionNm, mvarSectionID, mvarKeyID)
-        Return reply
+        Return AddKeyValue(KeyVal, KeyNm, SectionNm, mvarSectionID, mvarKeyID)
     End Function
     'method to add/update a key value to an existing section
     Public Function AddKeyValue(ByVal KeyVal As String, ByVal KeyNm As String, ByVal iSectionID As Integer) As Boolean
@@ -676,7 +671,6 @@ Public Class clsIniFile
     End Function
     'and the overloaded version of previous function
     Public Function AddSection(ByVal keyVals() As String, ByVal keyNms() As String, ByVal SectionNm As String) As Boolean
-        Dim reply As Boolean = AddSection(keyVals, keyNms, SectionNm, mvarSectionID)
-        Return reply
+        Return AddSection(keyVals, keyNms, SectionNm, mvarSectionID)
     End Function
 End Class

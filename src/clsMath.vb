@@ -1573,13 +1573,13 @@ Public Class clsMath
 
     Public Function PerimeterPolygon(ByVal Sides() As Double) As Double
         'RETURN THE PERIMETER OF A POLYGON
-        Dim X As Long
-        Dim intLbound As Long = LBound(Sides)
-        Dim intUbound As Long = UBound(Sides)
+        Dim X As Integer
+        Dim intLbound As Integer = LBound(Sides)
+        Dim intUbound As Integer = UBound(Sides)
 
         Dim dblReturn As Double = 0.0
         For X = intLbound To intUbound
-            dblReturn += Sides(CInt(X))
+            dblReturn += Sides(X)
         Next
 
         PerimeterPolygon = dblReturn
@@ -1840,8 +1840,7 @@ Public Class clsMath
     Private Function PointSideTest(ByVal linePt1 As pt2D, ByVal linePt2 As pt2D, ByVal ptTest As pt2D) As Double
         Dim ValueLeft As Double = (linePt2.X - linePt1.X) * (ptTest.Y - linePt1.Y)
         Dim ValueRight As Double = (ptTest.X - linePt1.X) * (linePt2.Y - linePt1.Y)
-        Dim ValueResult As Double = ValueLeft - ValueRight
-        PointSideTest = ValueResult
+        PointSideTest = ValueLeft - ValueRight
     End Function
 
     ''' <summary>
@@ -1850,8 +1849,7 @@ Public Class clsMath
     Private Function PointSideTest(ByVal linePt1 As pt3D, ByVal linePt2 As pt3D, ByVal ptTest As pt3D) As Double
         Dim ValueLeft As Double = (linePt2.X - linePt1.X) * (ptTest.Y - linePt1.Y)
         Dim ValueRight As Double = (ptTest.X - linePt1.X) * (linePt2.Y - linePt1.Y)
-        Dim ValueResult As Double = ValueLeft - ValueRight
-        PointSideTest = ValueResult
+        PointSideTest = ValueLeft - ValueRight
     End Function
 
     ''' <summary>
@@ -2010,7 +2008,6 @@ Public Class clsMath
         End If
 
         Dim a As Double = Alpha / Denominator
-        Dim b As Double = AB / Denominator
         ptIntersect.X = Line1Pt1.X + a * (Line1Pt2.X - Line1Pt1.X)
         ptIntersect.Y = Line1Pt1.Y + a * (Line1Pt2.Y - Line1Pt1.Y)
         GetIntersectionPoint2D = True

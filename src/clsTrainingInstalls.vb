@@ -80,7 +80,6 @@ Public Class clsTrainingInstalls
     Private Function InitClasses() As Boolean
         Dim intI As Integer
         Dim strKeyName As String
-        Dim strTemp As String
         mIni = New clsIniFile
         mIni.FileName = Path.Combine(My.Application.Info.DirectoryPath, "CyneLia_Training.ini")
 
@@ -94,7 +93,6 @@ Public Class clsTrainingInstalls
         mstrTrainingPath = mIni.GetKeyValue("ECAD_TRAINING", "GENERAL")
         mstrWorkspacePath = mIni.GetKeyValue("ECAD_WORKSPACE", "GENERAL")
         mstrTrainingDownloads = Path.Combine(mIni.GetKeyValue("ECAD_DOWNLOADS", "GENERAL"), "CyneLia")
-        strTemp = mIni.GetKeyValue("ECAD_DOWNLOADS", "GENERAL")
 
         mCoursesAvailable = 0
         ReDim mMyCourses(mMAX_COURSEID)
@@ -200,22 +198,16 @@ Public Class clsTrainingInstalls
     End Sub
 
     Public Function ProcessInstalls(ByVal FromWeb As Boolean) As Boolean
-        Dim MajStatus As String
-        Dim MinStatus As String
         Dim AllFolders As String()
         Dim i As Integer
         Dim j As Integer
         Dim k As Integer
-        Dim l As Integer
-        Dim m As Integer
-        Dim SupplementFolderIn As String
         Dim SupplementFolderOut As String
         Dim DoWorkspace As Boolean
         Dim SourceFolder As String
         Dim DestinationFolder As String
         Dim TempFolder As String
         Dim ConfigFile As String
-        Dim TempFile As String
         Dim ShortcutArgs As String
 
 
@@ -225,7 +217,7 @@ Public Class clsTrainingInstalls
                 If Not mFilesAndFolders.CreatePath(mstrTrainingDownloads) Then
                     MsgBox("Cannot create required folder for downloads" & vbNewLine & mstrTrainingDownloads,
                            MsgBoxStyle.Exclamation, My.Application.Info.Title)
-                    frmStatus.Hide()
+                    StatusForm.Hide()
                     Exit Function
                 End If
             End If
@@ -253,8 +245,7 @@ Public Class clsTrainingInstalls
                         DestinationFolder = mMyCourses(i).WorkspacePathOut & "\" & WorkspaceFolders(j)
                         If StrComp(WorkspaceFolders(j), "Projects", CompareMethod.Text) = 0 Then
                             If Not mFilesAndFolders.CreatePath(DestinationFolder) Then
-                                TempFolder = "Cannot create folder" & vbNewLine & DestinationFolder
-                                MsgBox(TempFolder, MsgBoxStyle.Exclamation, My.Application.Info.Title)
+                                MsgBox("Cannot create folder" & vbNewLine & DestinationFolder, MsgBoxStyle.Exclamation, My.Application.Info.Title)
                                 StatusForm.Hide()
                                 Exit Function
                             End If
@@ -278,8 +269,7 @@ Public Class clsTrainingInstalls
                 SourceFolder = mMyCourses(i).WorkspacePathIn & "\Projects\" & mMyCourses(i).ConfigProject & ".pcf"
                 DestinationFolder = mMyCourses(i).WorkspacePathOut & "\Projects\" & mMyCourses(i).ConfigProject & ".pcf"
                 If Not File.Exists(SourceFolder) Then
-                    TempFolder = "Cannot find project file for " & mMyCourses(i).ConfigProject & vbNewLine & SourceFolder
-                    MsgBox(TempFolder, MsgBoxStyle.Exclamation, My.Application.Info.Title)
+                    MsgBox("Cannot find project file for " & mMyCourses(i).ConfigProject & vbNewLine & SourceFolder, MsgBoxStyle.Exclamation, My.Application.Info.Title)
                     StatusForm.Hide()
                     Exit Function
                 End If
@@ -353,10 +343,6 @@ Public Class clsTrainingInstalls
     Public Function WriteConfig(ByRef OutFile As String) As Boolean
         Dim MyFile As System.IO.StreamWriter
         Dim myEx As Exception = Nothing
-        Dim strWorkspace As String
-        Dim strSystem As String
-        Dim strPath As String
-        Dim strCfgFile As String
 
         Try
             MyFile = New System.IO.StreamWriter(OutFile)

@@ -223,7 +223,7 @@ Public Class frmMain
         Dim i As Int64
 
         ' Course list
-        For i = 1 To CLng(myTraining.CourseCount)
+        For i = 1 To myTraining.CourseCount
             ' item
             Select Case i
                 Case 13
