@@ -553,12 +553,12 @@ Public Class clsMath
 
     ''' <summary>
     ''' Plan distance from TestPt to the closed segment, with IntPt receiving the nearest point.
-    ''' Returns -1, leaving IntPt untouched, when the segment is shorter than 0.00001. (1,1) against
+    ''' Returns -1, leaving IntPt untouched, when the segment is shorter than ZERO. (1,1) against
     ''' (0,0)-(2,0) gives u = 0.5, IntPt (1,0) and distance 1.
     ''' </summary>
     Public Function DistancePointToLine2D(ByVal TestPt As pt2D, ByVal LinePt1 As pt2D, ByVal LinePt2 As pt2D, ByRef IntPt As pt2D) As Double
         Dim LineLength As Double = DistanceBetweenPoints2D(LinePt1, LinePt2)
-        If LineLength < 0.00001 Then
+        If LineLength < ZERO Then
             DistancePointToLine2D = -1
             Exit Function
         End If
@@ -569,9 +569,9 @@ Public Class clsMath
             + (TestPt.Y - LinePt1.Y) * (LinePt2.Y - LinePt1.Y)) _
              / (LineLength * LineLength)
 
-        ' The lower cutoff is 0.00001 rather than 0, so projections landing within that fraction
+        ' The lower cutoff is ZERO rather than 0, so projections landing within that fraction
         ' of LinePt1 are answered by the endpoint.
-        If (u < 0.00001) Or (u > 1) Then
+        If (u < ZERO) Or (u > 1) Then
             ' CLOSEST POINT DOES NOT FALL WITHIN THE LINE SEGMENT, 
             ' TAKE THE SHORTER DISTANCE TO AN ENDPOINT
             IntPt.X = DistanceBetweenPoints2D(TestPt, LinePt1)
@@ -596,7 +596,7 @@ Public Class clsMath
     ''' </summary>
     Public Function DistancePointToLine2D(ByVal TestPt As pt3D, ByVal LinePt1 As pt3D, ByVal LinePt2 As pt3D, ByRef IntPt As pt3D) As Double
         Dim LineLength As Double = DistanceBetweenPoints2D(LinePt1, LinePt2)
-        If LineLength < 0.00001 Then
+        If LineLength < ZERO Then
             DistancePointToLine2D = -1
             Exit Function
         End If
@@ -605,7 +605,7 @@ Public Class clsMath
             + (TestPt.Y - LinePt1.Y) * (LinePt2.Y - LinePt1.Y)) _
              / (LineLength * LineLength)
 
-        If (u < 0.00001) Or (u > 1) Then
+        If (u < ZERO) Or (u > 1) Then
             ' CLOSEST POINT DOES NOT FALL WITHIN THE LINE SEGMENT, 
             ' TAKE THE SHORTER DISTANCE TO AN ENDPOINT
             IntPt.X = DistanceBetweenPoints2D(TestPt, LinePt1)

@@ -5,7 +5,7 @@ Imports Microsoft.VisualBasic.FileIO.FileSystem
 Imports System.IO
 Public Class clsTrainingInstalls
 
-    Private Const mMAX_COURSEID As Integer = 26
+    Private Const mMAX_COURSEID As Integer = CourseID.idMax
     Private Const mLABFILES_URL As String = "http://www.cynelia.example/downloads/labfiles/"
 
     Public Enum CourseID As Integer

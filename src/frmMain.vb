@@ -95,26 +95,26 @@ Public Class frmMain
     Private Sub EnableByExistingFiles()
 
         With Me
-            .ckCourse_ir_site.Enabled = myTraining.FilesExistForID(15)
-            .ckCourse_ir_survey.Enabled = myTraining.FilesExistForID(16)
-            .ckCourse_ir_dataacq.Enabled = myTraining.FilesExistForID(18)
-            .ckCourse_ir_surface.Enabled = myTraining.FilesExistForID(19)
+            .ckCourse_ir_site.Enabled = myTraining.FilesExistForID(clsTrainingInstalls.CourseID.idIR_Site)
+            .ckCourse_ir_survey.Enabled = myTraining.FilesExistForID(clsTrainingInstalls.CourseID.idIR_Survey)
+            .ckCourse_ir_dataacq.Enabled = myTraining.FilesExistForID(clsTrainingInstalls.CourseID.idIR_DataAcquisition)
+            .ckCourse_ir_surface.Enabled = myTraining.FilesExistForID(clsTrainingInstalls.CourseID.idIR_SurfaceCreation)
 
-            .ckCourse_map_finishing.Enabled = myTraining.FilesExistForID(23)
-            .ckCourse_map_fund.Enabled = myTraining.FilesExistForID(22)
+            .ckCourse_map_finishing.Enabled = myTraining.FilesExistForID(clsTrainingInstalls.CourseID.idMap_Finish)
+            .ckCourse_map_fund.Enabled = myTraining.FilesExistForID(clsTrainingInstalls.CourseID.idMap_Fund)
 
-            .ckCourse_ustn_geotools.Enabled = myTraining.FilesExistForID(5)
-            .ckCourse_ustn_Descartes.Enabled = myTraining.FilesExistForID(26)
+            .ckCourse_ustn_geotools.Enabled = myTraining.FilesExistForID(clsTrainingInstalls.CourseID.idUstn_GeoTools)
+            .ckCourse_ustn_Descartes.Enabled = myTraining.FilesExistForID(clsTrainingInstalls.CourseID.idUstn_Descartes)
 
-            .ckCourse_map_administrator.Enabled = myTraining.FilesExistForID(24)
+            .ckCourse_map_administrator.Enabled = myTraining.FilesExistForID(clsTrainingInstalls.CourseID.idMap_Admin)
 
-            .ckCourse_ustn_fund_civil.Enabled = myTraining.FilesExistForID(1)
-            .ckCourse_ustn_intermediate.Enabled = myTraining.FilesExistForID(12)
-            .ckCourse_ustn_administrator.Enabled = myTraining.FilesExistForID(11)
-            .ckCourse_ustn_powertools.Enabled = myTraining.FilesExistForID(6)
-            .ckCourse_ustn_printorg.Enabled = myTraining.FilesExistForID(8)
-            .ckCourse_ustn_update.Enabled = myTraining.FilesExistForID(3)
-            .ckCourse_ustn_vba.Enabled = myTraining.FilesExistForID(10)
+            .ckCourse_ustn_fund_civil.Enabled = myTraining.FilesExistForID(clsTrainingInstalls.CourseID.idUstn_Fund_Civil)
+            .ckCourse_ustn_intermediate.Enabled = myTraining.FilesExistForID(clsTrainingInstalls.CourseID.idUstn_Intermediate)
+            .ckCourse_ustn_administrator.Enabled = myTraining.FilesExistForID(clsTrainingInstalls.CourseID.idUstn_Admin)
+            .ckCourse_ustn_powertools.Enabled = myTraining.FilesExistForID(clsTrainingInstalls.CourseID.idUstn_PowerTools)
+            .ckCourse_ustn_printorg.Enabled = myTraining.FilesExistForID(clsTrainingInstalls.CourseID.idUstn_PrintOrg)
+            .ckCourse_ustn_update.Enabled = myTraining.FilesExistForID(clsTrainingInstalls.CourseID.idUstn_Update_Civil)
+            .ckCourse_ustn_vba.Enabled = myTraining.FilesExistForID(clsTrainingInstalls.CourseID.idUstn_VBA)
         End With
 
     End Sub
@@ -226,36 +226,36 @@ Public Class frmMain
         For i = 1 To myTraining.CourseCount
             ' item
             Select Case i
-                Case 13
+                Case clsTrainingInstalls.CourseID.idIR_Fund
                     myTraining.SetInstallFilesForID(i, False)
-                Case 17
+                Case clsTrainingInstalls.CourseID.idIR_RoadwayDesigner
                     myTraining.SetInstallFilesForID(i, False)
-                Case 15 : myTraining.SetInstallFilesForID(i, ckCourse_ir_site.Checked And ckCourse_ir_site.Enabled)
-                Case 16 : myTraining.SetInstallFilesForID(i, ckCourse_ir_survey.Checked And ckCourse_ir_survey.Enabled)
-                Case 19 : myTraining.SetInstallFilesForID(i, ckCourse_ir_surface.Checked And ckCourse_ir_surface.Enabled)
-                Case 18 : myTraining.SetInstallFilesForID(i, ckCourse_ir_dataacq.Checked And ckCourse_ir_dataacq.Enabled)
-                Case 14
+                Case clsTrainingInstalls.CourseID.idIR_Site : myTraining.SetInstallFilesForID(i, ckCourse_ir_site.Checked And ckCourse_ir_site.Enabled)
+                Case clsTrainingInstalls.CourseID.idIR_Survey : myTraining.SetInstallFilesForID(i, ckCourse_ir_survey.Checked And ckCourse_ir_survey.Enabled)
+                Case clsTrainingInstalls.CourseID.idIR_SurfaceCreation : myTraining.SetInstallFilesForID(i, ckCourse_ir_surface.Checked And ckCourse_ir_surface.Enabled)
+                Case clsTrainingInstalls.CourseID.idIR_DataAcquisition : myTraining.SetInstallFilesForID(i, ckCourse_ir_dataacq.Checked And ckCourse_ir_dataacq.Enabled)
+                Case clsTrainingInstalls.CourseID.idIR_Update
                     myTraining.SetInstallFilesForID(i, False)
-                Case 24, 25
+                Case clsTrainingInstalls.CourseID.idMap_Admin, clsTrainingInstalls.CourseID.idMap_Cadastral
                     myTraining.SetInstallFilesForID(i, False)
-                Case 23 : myTraining.SetInstallFilesForID(i, ckCourse_map_finishing.Checked And ckCourse_map_finishing.Enabled)
-                Case 22 : myTraining.SetInstallFilesForID(i, ckCourse_map_fund.Checked And ckCourse_map_fund.Enabled)
-                Case 11 : myTraining.SetInstallFilesForID(i, ckCourse_ustn_administrator.Checked And ckCourse_ustn_administrator.Enabled)
-                Case 2 : myTraining.SetInstallFilesForID(i, False)
-                Case 1 : myTraining.SetInstallFilesForID(i, ckCourse_ustn_fund_civil.Checked And ckCourse_ustn_fund_civil.Enabled)
-                Case 12 : myTraining.SetInstallFilesForID(i, ckCourse_ustn_intermediate.Checked And ckCourse_ustn_intermediate.Enabled)
-                Case 5 : myTraining.SetInstallFilesForID(i, ckCourse_ustn_geotools.Checked And ckCourse_ustn_geotools.Enabled)
-                Case 6 : myTraining.SetInstallFilesForID(i, ckCourse_ustn_powertools.Checked And ckCourse_ustn_powertools.Enabled)
-                Case 7
+                Case clsTrainingInstalls.CourseID.idMap_Finish : myTraining.SetInstallFilesForID(i, ckCourse_map_finishing.Checked And ckCourse_map_finishing.Enabled)
+                Case clsTrainingInstalls.CourseID.idMap_Fund : myTraining.SetInstallFilesForID(i, ckCourse_map_fund.Checked And ckCourse_map_fund.Enabled)
+                Case clsTrainingInstalls.CourseID.idUstn_Admin : myTraining.SetInstallFilesForID(i, ckCourse_ustn_administrator.Checked And ckCourse_ustn_administrator.Enabled)
+                Case clsTrainingInstalls.CourseID.idUstn_Fund_Arch : myTraining.SetInstallFilesForID(i, False)
+                Case clsTrainingInstalls.CourseID.idUstn_Fund_Civil : myTraining.SetInstallFilesForID(i, ckCourse_ustn_fund_civil.Checked And ckCourse_ustn_fund_civil.Enabled)
+                Case clsTrainingInstalls.CourseID.idUstn_Intermediate : myTraining.SetInstallFilesForID(i, ckCourse_ustn_intermediate.Checked And ckCourse_ustn_intermediate.Enabled)
+                Case clsTrainingInstalls.CourseID.idUstn_GeoTools : myTraining.SetInstallFilesForID(i, ckCourse_ustn_geotools.Checked And ckCourse_ustn_geotools.Enabled)
+                Case clsTrainingInstalls.CourseID.idUstn_PowerTools : myTraining.SetInstallFilesForID(i, ckCourse_ustn_powertools.Checked And ckCourse_ustn_powertools.Enabled)
+                Case clsTrainingInstalls.CourseID.idUstn_PowerUser
                     myTraining.SetInstallFilesForID(i, False)
-                Case 8 : myTraining.SetInstallFilesForID(i, ckCourse_ustn_printorg.Checked And ckCourse_ustn_printorg.Enabled)
-                Case 9
+                Case clsTrainingInstalls.CourseID.idUstn_PrintOrg : myTraining.SetInstallFilesForID(i, ckCourse_ustn_printorg.Checked And ckCourse_ustn_printorg.Enabled)
+                Case clsTrainingInstalls.CourseID.idUstn_Raster
                     myTraining.SetInstallFilesForID(i, False)
-                Case 4
+                Case clsTrainingInstalls.CourseID.idUstn_Update_Arch
                     myTraining.SetInstallFilesForID(i, False)
-                Case 3 : myTraining.SetInstallFilesForID(i, ckCourse_ustn_update.Checked And ckCourse_ustn_update.Enabled)
-                Case 10 : myTraining.SetInstallFilesForID(i, ckCourse_ustn_vba.Checked And ckCourse_ustn_vba.Enabled)
-                Case 26
+                Case clsTrainingInstalls.CourseID.idUstn_Update_Civil : myTraining.SetInstallFilesForID(i, ckCourse_ustn_update.Checked And ckCourse_ustn_update.Enabled)
+                Case clsTrainingInstalls.CourseID.idUstn_VBA : myTraining.SetInstallFilesForID(i, ckCourse_ustn_vba.Checked And ckCourse_ustn_vba.Enabled)
+                Case clsTrainingInstalls.CourseID.idUstn_Descartes
                     myTraining.SetInstallFilesForID(i, ckCourse_ustn_Descartes.Checked And ckCourse_ustn_Descartes.Enabled)
             End Select
 
